@@ -1,0 +1,42 @@
+Public Class Drawing
+
+    ''' <summary>
+    ''' Both indices run 0 to 15, giving 16×16 cells.
+    ''' </summary>
+    Private tipstate(15, 15) As Battle_Tip
+
+    Private partys As New Party
+    '描画クラスの初期化
+    Public Sub New(ByVal party As Party)
+        Dim x_i, y_i As Integer
+        ' This replaces the Party made by the field initializer, so drawing and caller share one
+        ' Party.
+        partys = party '変数への代入：渡されたパーティークラスを保持
+
+        '戦闘マスの状態を保持する２次元配列の要素クラスの初期化
+        For y_i = 0 To 15
+            For x_i = 0 To 15
+                ' Every cell is filled here, so Tip_State reads never return Nothing until a
+                ' setter stores it.
+                tipstate(y_i, x_i) = New Battle_Tip
+            Next
+        Next
+    End Sub
+
+
+    'Paint処理中に、呼び出す描画指令命令
+    Public Sub battle_drawing()
+
+    End Sub
+
+    '外部への公開プロパティ：戦闘マスの状態を引き渡す
+    Default Public Property Tip_State(ByVal x As Integer, ByVal y As Integer) As Battle_Tip
+        Get
+            Return tipstate(x, y)
+        End Get
+        Set(ByVal Value As Battle_Tip)
+            tipstate(x, y) = Value
+        End Set
+    End Property
+
+End Class

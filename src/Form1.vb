@@ -1,0 +1,48 @@
+Public Class Form1
+
+    Public Sub New()
+        MyBase.New()
+
+        'この呼び出しは Windows フォーム デザイナで必要です。
+        InitializeComponent()
+
+        AddHandler Me.Load, AddressOf Form1_Load
+    End Sub
+
+
+    ''' <summary>
+    ''' These initializers run in declaration order, each using the ones above it.
+    ''' </summary>
+    Private party As New Party
+
+    'マウスポインターの座標
+    Private mouse_p As Point
+
+    '表示クラスの実体
+    Private drawings As New Drawing(party)
+
+    '戦闘参加指令クラスの実体
+    Private battle As New Battle(party, drawings)
+
+    'テーブルの実行クラス
+    Private battle_tables As New Battle_table(party, drawings, battle)
+
+    Private Sub PictureBox1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PictureBox1.Click
+        ' Converts the screen cursor position into coordinates inside the 600×600 box.
+        mouse_p = PictureBox1.PointToClient(Cursor.Position)
+        ' Clicks reach the battle only during a party turn.
+        If battle.party_turn_on = True Then
+            battle.click_point(mouse_p.X, mouse_p.Y)
+
+        End If
+        PictureBox1.Invalidate()
+        Label1.Text = battle.test
+
+    End Sub
+
+    Private Sub PictureBox1_Paint(ByVal sender As System.Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles PictureBox1.Paint
+        drawings.Draw_Graphics(e.Graphics)
+        ' Invalidating inside Paint queues another paint, so the box keeps redrawing.
+        PictureBox1.Invalidate()
+    End Sub
+End Class
