@@ -3,12 +3,12 @@ Public Class Battle
     'ターンが確定しているか？
     Private turn_kettei As Boolean
 
-    Private sp_count_OK_sub(4) As Boolean
+    Private sp_count_OK_sub(9) As Boolean
 
     Private sp_count_OK As Boolean
 
     '砂時計カウント
-    Private sp_count(4) As Integer
+    Private sp_count(9) As Integer
 
     'パーティークラスの実体
     Private partys As New Party
@@ -16,8 +16,8 @@ Public Class Battle
     '戦闘描画クラスの実体
     Private drawings As Drawing
 
-    'アクタークラスの状態を保持する一次元配列：配列値5の要素まで
-    Private chara(4) As Actor
+    'アクタークラスの状態を保持する一次元配列：配列値10の要素まで（0～4が味方、5～9が敵）
+    Private chara(9) As Actor
 
     'ターンがどのキャラのものか？の状態を保持する番号
     Public turn_chara As Integer
@@ -38,6 +38,73 @@ Public Class Battle
 
     Private rr As Random
 
+    '戦闘クラスの初期化
+    Public Sub New(ByVal party As Party, ByVal drawing As Drawing)
+        Dim x_i As Integer
+        partys = party
+        drawings = drawing
+        rr = New Random
+
+        'パーティーのアクターを0～4、敵のアクターを5～9に保持
+        For x_i = 0 To 4
+            chara(x_i) = partys.party_state(x_i)
+            chara(x_i + 5) = partys.enemy_state(x_i)
+        Next
+    End Sub
+
+    'その時点でどのキャラのターンか？を決定
+    Public Sub turn_WHO()
+        Dim x_i, y_i As Integer
+        turn_kettei = False
+
+        Do Until turn_kettei = True
+            '砂時計カウントが満タン（100）のキャラを探す：同時なら戦闘時のターン優先度の高いキャラが先
+            sp_count_OK = False
+            For x_i = 0 To 9
+                sp_count_OK_sub(x_i) = chara(x_i).exists And sp_count(x_i) >= 100
+                If sp_count_OK_sub(x_i) = True Then
+                    If sp_count_OK = False OrElse chara(x_i).turn_p > chara(turn_chara).turn_p Then
+                        turn_chara = x_i
+                    End If
+                    sp_count_OK = True
+                End If
+            Next
+
+            If sp_count_OK = True Then
+                sp_count(turn_chara) = 0
+                turn_kettei = True
+            Else
+                '砂時計カウントをスピード分進める
+                For x_i = 0 To 9
+                    If chara(x_i).exists = True Then
+                        sp_count(x_i) = sp_count(x_i) + chara(x_i).Speed
+                    End If
+                Next
+            End If
+        Loop
+
+        'ターンのキャラが移動可能なマスを記録
+        For y_i = 0 To 15
+            For x_i = 0 To 15
+                drawings.Tip_State(x_i, y_i).actor_move_enable = active_area_OK(x_i, y_i)
+            Next
+        Next
+    End Sub
+
+    'マウスクリックされたマスが移動範囲内なら、ターンのキャラを移動してターン終了
+    Public Sub click_point(ByVal x As Integer, ByVal y As Integer)
+        click_x = x \ Drawing.tip_size
+        click_y = y \ Drawing.tip_size
+
+        If x >= 0 And y >= 0 And click_x <= 15 And click_y <= 15 Then
+            If active_area_OK(click_x, click_y) = True Then
+                chara(turn_chara).p_x = click_x
+                chara(turn_chara).p_y = click_y
+                party_turn_on = False
+            End If
+        End If
+    End Sub
+
     Public Function active_area_OK(ByVal x As Integer, ByVal y As Integer) As Boolean
         ' Range is Manhattan distance: from (3,5) to (6,6) is 3+1=4, allowed when move is 4.
         Dim p_x As Integer = Math.Abs(x - chara(turn_chara).p_x)
@@ -57,9 +124,8 @@ Public Class Battle
         Dim ans As Boolean = False
 
         Do Until ans = True
-            ' Next(15) returns 0 to 14, so row and column 15 are never picked.
-            x = rr.Next(15)
-            y = rr.Next(15)
+            x = rr.Next(16)
+            y = rr.Next(16)
             If active_area_OK(x, y) = True Then
                 chara(turn_chara).p_x = x
                 chara(turn_chara).p_y = y
