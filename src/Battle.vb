@@ -61,7 +61,7 @@ Public Class Battle
             '砂時計カウントが満タン（100）のキャラを探す：同時なら戦闘時のターン優先度の高いキャラが先
             sp_count_OK = False
             For x_i = 0 To 9
-                sp_count_OK_sub(x_i) = chara(x_i).exists And sp_count(x_i) >= 100
+                sp_count_OK_sub(x_i) = sp_count(x_i) >= 100
                 If sp_count_OK_sub(x_i) = True Then
                     If sp_count_OK = False OrElse chara(x_i).turn_p > chara(turn_chara).turn_p Then
                         turn_chara = x_i
@@ -96,7 +96,7 @@ Public Class Battle
         click_x = x \ Drawing.tip_size
         click_y = y \ Drawing.tip_size
 
-        If x >= 0 And y >= 0 And click_x <= 15 And click_y <= 15 Then
+        If click_x <= 15 And click_y <= 15 Then
             If active_area_OK(click_x, click_y) = True Then
                 chara(turn_chara).p_x = click_x
                 chara(turn_chara).p_y = click_y
