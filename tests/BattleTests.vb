@@ -53,7 +53,7 @@ Public Class BattleTests
         Assert.Equal(Color.Cyan.ToArgb, bmp.GetPixel(tip_center(2), tip_center(3)).ToArgb)
         Assert.Equal(Color.Red.ToArgb, bmp.GetPixel(tip_center(12), tip_center(9)).ToArgb)
         Assert.Equal(Color.DarkBlue.ToArgb, bmp.GetPixel(tip_center(3), tip_center(3)).ToArgb)
-        ' アクターが存在しないマス（0, 0）は描画しない
+        'アクターが存在しないマス（0, 0）は描画しない
         Assert.Equal(Color.Black.ToArgb, bmp.GetPixel(tip_center(0), tip_center(0)).ToArgb)
     End Sub
 
