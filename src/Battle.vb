@@ -34,7 +34,7 @@ Public Class Battle
     '味方の行動がＯＫな状態かを保持する変数
     Public party_turn_on As Boolean
 
-    Public test As Integer
+    Public enemy_move_count As Integer
 
     Private rr As Random
 
@@ -132,7 +132,7 @@ Public Class Battle
 
                 ans = True
                 ' Counts enemy moves; Form1 shows it on Label1.
-                test = test + 1
+                enemy_move_count = enemy_move_count + 1
             End If
         Loop
     End Sub

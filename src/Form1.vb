@@ -66,7 +66,7 @@ Public Class Form1
 
         End If
         PictureBox1.Invalidate()
-        Label1.Text = battle.test
+        Label1.Text = battle.enemy_move_count
 
     End Sub
 

@@ -34,7 +34,7 @@ Public Class BattleTests
         run_to_party_turn()
 
         Assert.Equal(0, battle.turn_chara)
-        Assert.True(battle.test > 0)
+        Assert.True(battle.enemy_move_count > 0)
         Assert.True(drawings.Tip_State(3, 4).actor_move_enable)
         Assert.False(drawings.Tip_State(4, 4).actor_move_enable)
     End Sub
@@ -99,7 +99,7 @@ Public Class BattleTests
         Assert.Equal(6, party.party_state(0).p_y)
 
         run_to_party_turn()
-        Assert.Equal(1, battle.test)
+        Assert.Equal(1, battle.enemy_move_count)
     End Sub
 
     <Fact>
@@ -132,7 +132,7 @@ Public Class BattleTests
         Next
 
         Assert.True(edge)
-        Assert.Equal(100, battle.test)
+        Assert.Equal(100, battle.enemy_move_count)
         Assert.False(battle.party_turn_on)
     End Sub
 
