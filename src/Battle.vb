@@ -36,14 +36,14 @@ Public Class Battle
 
     Public enemy_move_count As Integer
 
-    Private rr As Random
+    Private rand As Random
 
     '戦闘クラスの初期化
     Public Sub New(ByVal party As Party, ByVal drawing As Drawing)
         Dim x_i As Integer
         partys = party
         drawings = drawing
-        rr = New Random
+        rand = New Random
 
         'パーティーのアクターを0～4、敵のアクターを5～9に保持
         For x_i = 0 To 4
@@ -124,8 +124,8 @@ Public Class Battle
         Dim ans As Boolean = False
 
         Do Until ans = True
-            x = rr.Next(16)
-            y = rr.Next(16)
+            x = rand.Next(16)
+            y = rand.Next(16)
             If active_area_OK(x, y) = True Then
                 chara(turn_chara).p_x = x
                 chara(turn_chara).p_y = y
