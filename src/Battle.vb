@@ -107,11 +107,11 @@ Public Class Battle
 
     Public Function active_area_OK(ByVal x As Integer, ByVal y As Integer) As Boolean
         ' Range is Manhattan distance: from (3,5) to (6,6) is 3+1=4, allowed when move is 4.
-        Dim p_x As Integer = Math.Abs(x - chara(turn_chara).p_x)
-        Dim p_y As Integer = Math.Abs(y - chara(turn_chara).p_y)
+        Dim dist_x As Integer = Math.Abs(x - chara(turn_chara).p_x)
+        Dim dist_y As Integer = Math.Abs(y - chara(turn_chara).p_y)
 
         '移動ルール：ＸとＹの絶対値の和が移動力以下の場合はエリアＯＫにする
-        If p_x + p_y <= chara(turn_chara).move Then
+        If dist_x + dist_y <= chara(turn_chara).move Then
             Return True
         End If
         Return False
