@@ -25,7 +25,7 @@ Public Class Drawing
             For x_i = 0 To 15
                 ' Every cell is filled here, so Tip_State reads never return Nothing until a
                 ' setter stores it.
-                tipstate(y_i, x_i) = New Battle_Tip
+                tipstate(x_i, y_i) = New Battle_Tip
             Next
         Next
     End Sub
