@@ -1,5 +1,5 @@
 ''' <summary>
-''' One test a job of shared/jobs.md, with Party, Drawing, Battle and Battle_table joined as Form1 joins them.
+''' Tests of the battle, with Party, Drawing, Battle and Battle_table joined as Form1 joins them.
 ''' </summary>
 Public Class BattleTests
 
